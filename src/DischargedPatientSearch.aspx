@@ -97,51 +97,6 @@
      <div id="divBorder" class="LGBorder" style=" width: 100%; color: Black;box-sizing: border-box;padding: 4px;margin-top:2px; ">
      <asp:Repeater ID="rptpat" runat="server">
      <HeaderTemplate>
-     </HeaderTemplate>
-     <ItemTemplate>
-    <tr  class="Selectedrow" > 
-    <td><%# Container.ItemIndex + 1 %></td>
-     <td >        
-       
-    
-
-           <%# If(Not IsDBNull(Container.DataItem("IPD_DATE")), New GenFunction().GetDateString(Container.DataItem("IPD_DATE"), "dd/MM/yyyy hh:mm tt"), "") %> 
-
-
-         <input type="hidden" id="hdnipnum" runat="server" value='<%# Container.DataItem("IP_NO") %>' />
-     </td>
-      <td >
-        
-           <%# If(Not IsDBNull(Container.DataItem("IPD_DISC")), New GenFunction().GetDateString(Container.DataItem("IPD_DISC"), "dd/MM/yyyy hh:mm tt"), "") %> 
-     </td>
-     <td>
-         <asp:Label ID="lblpatno" runat="server" Text='<%# Container.DataItem("PT_NO") %>'></asp:Label>
-     </td>
-     <td class="PInfoTd" style=" max-width: 100px; text-overflow: ellipsis; overflow: hidden;">
-       <img id="imgPatient" class="PLink" style="width: 20px;" src='<%# IIf(Eval("PtPhoto").ToString() = "", "../Img/nophoto.png", Eval("Photo") & "/" & Eval("PtPhoto")) %>'
-                                            data-ptno='<%# Eval("PT_NO") %>' data-docode='<%# Eval("DO_CODE") %>' alt="" />
-         <asp:Label ID="lblpatname" runat="server" ToolTip='<%# Container.DataItem("SAC_ALIAS").ToString().Replace(".", "") & ". " & Container.DataItem("PTC_PTNAME") %>' Text='<%# Container.DataItem("SAC_ALIAS").ToString().Replace(".", "") & ". " & Container.DataItem("PTC_PTNAME") %>'></asp:Label>
-     </td>
-     <td style=" max-width: 100px; text-overflow: ellipsis; overflow: hidden;" >
-         <asp:Label ID="lbldocname" runat="server" ToolTip='<%# Container.DataItem("doc_name").ToString().Replace("..", ".") %>' Text='<%# Container.DataItem("doc_name").ToString().Replace("..", ".") %>'></asp:Label>
-     </td>
-     <td>
-          <asp:Label ID="lblbed" runat="server" Text='<%# Container.DataItem("BDC_NO") %>'></asp:Label>
-     </td>
-     <td>
-          <asp:Label ID="lblward" runat="server" Text='<%# Container.DataItem("NSC_ALIAS") %>'></asp:Label>
-     </td>
-     <td>
-          <asp:Label ID="lbloccupied" runat="server" Text='<%# Container.DataItem("RMC_OCCUPBY") %>'></asp:Label>
-     </td>
-     
-    </tr>
-    </ItemTemplate>
-     <FooterTemplate>
-    </table>
-    </FooterTemplate>
-    </asp:Repeater>
-      
     <table id="tblpatlist" style="width: 100%;">
     <thead>
     <th class="DJDmath">
@@ -189,7 +144,51 @@
     
      
     </thead>
+     </HeaderTemplate>
+     <ItemTemplate>
+    <tr  class="Selectedrow" > 
+    <td><%# Container.ItemIndex + 1 %></td>
+     <td >        
+       
+    
+
+           <%# If(Not IsDBNull(Container.DataItem("IPD_DATE")), New GenFunction().GetDateString(Container.DataItem("IPD_DATE"), "dd/MM/yyyy hh:mm tt"), "") %> 
+
+
+         <input type="hidden" id="hdnipnum" runat="server" value='<%# Container.DataItem("IP_NO") %>' />
+     </td>
+      <td >
+        
+           <%# If(Not IsDBNull(Container.DataItem("IPD_DISC")), New GenFunction().GetDateString(Container.DataItem("IPD_DISC"), "dd/MM/yyyy hh:mm tt"), "") %> 
+     </td>
+     <td>
+         <asp:Label ID="lblpatno" runat="server" Text='<%# Container.DataItem("PT_NO") %>'></asp:Label>
+     </td>
+     <td class="PInfoTd" style=" max-width: 100px; text-overflow: ellipsis; overflow: hidden;">
+       <img id="imgPatient" class="PLink" style="width: 20px;" src='<%# IIf(Eval("PtPhoto").ToString() = "", "../Img/nophoto.png", Eval("Photo") & "/" & Eval("PtPhoto")) %>'
+                                            data-ptno='<%# Eval("PT_NO") %>' data-docode='<%# Eval("DO_CODE") %>' alt="" />
+         <asp:Label ID="lblpatname" runat="server" ToolTip='<%# Container.DataItem("SAC_ALIAS").ToString().Replace(".", "") & ". " & Container.DataItem("PTC_PTNAME") %>' Text='<%# Container.DataItem("SAC_ALIAS").ToString().Replace(".", "") & ". " & Container.DataItem("PTC_PTNAME") %>'></asp:Label>
+     </td>
+     <td style=" max-width: 100px; text-overflow: ellipsis; overflow: hidden;" >
+         <asp:Label ID="lbldocname" runat="server" ToolTip='<%# Container.DataItem("doc_name").ToString().Replace("..", ".") %>' Text='<%# Container.DataItem("doc_name").ToString().Replace("..", ".") %>'></asp:Label>
+     </td>
+     <td>
+          <asp:Label ID="lblbed" runat="server" Text='<%# Container.DataItem("BDC_NO") %>'></asp:Label>
+     </td>
+     <td>
+          <asp:Label ID="lblward" runat="server" Text='<%# Container.DataItem("NSC_ALIAS") %>'></asp:Label>
+     </td>
+     <td>
+          <asp:Label ID="lbloccupied" runat="server" Text='<%# Container.DataItem("RMC_OCCUPBY") %>'></asp:Label>
+     </td>
+     
+    </tr>
+    </ItemTemplate>
+     <FooterTemplate>
     </table>
+    </FooterTemplate>
+    </asp:Repeater>
+      
     </div>
      </ContentTemplate>
      <Triggers>

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Imports Microsoft.VisualBasic
 Imports System.Data
 
-Partial Class IP_DischargedPatientSearch
+Partial Public Class IP_DischargedPatientSearch
     Inherits System.Web.UI.Page
     Dim GF As New GenFunction
 

@@ -112,13 +112,13 @@ Namespace ASP
             parameterContainer.Controls(1).RenderControl(writer)
             parameterContainer.Controls(2).RenderControl(writer)
             parameterContainer.Controls(3).RenderControl(writer)
-            Me.WriteUTF8ResourceString(writer, 0, 349, True)
+            Me.WriteUTF8ResourceString(writer, 0, 5, True)
             parameterContainer.Controls(4).RenderControl(writer)
-            Me.WriteUTF8ResourceString(writer, 349, 288, True)
+            Me.WriteUTF8ResourceString(writer, 5, 5, True)
             parameterContainer.Controls(5).RenderControl(writer)
-            Me.WriteUTF8ResourceString(writer, 637, 3908, True)
+            Me.WriteUTF8ResourceString(writer, 10, 618, True)
             writer.Write(HttpUtility.JavaScriptStringEncode(Request("DoCode")))
-            Me.WriteUTF8ResourceString(writer, 4545, 7892, True)
+            Me.WriteUTF8ResourceString(writer, 628, 522, True)
         End Sub
 
         <DebuggerNonUserCode()>
@@ -219,7 +219,7 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Sub BuildPatientHeaderTemplate(ByVal container As Control)
             Dim parser As IParserAccessor = container
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12437, 704, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1150, 737, True))
         End Sub
 
         <DebuggerNonUserCode()>
@@ -455,7 +455,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "  " & vbCrLf & "       <div id=""SummaryDiv"" style=""width:100%;box-sizing:border-box;margin-top:40px;padding:4px;"" >" & vbCrLf & "         "))
             progress = BuildDivLoadMessage()
             parser.AddParsedSubObject(progress)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13141, 275, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1887, 149, True))
             fromBox = BuildTxtfrom()
             parser.AddParsedSubObject(fromBox)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                       </td>" & vbCrLf & "                   <td>" & vbCrLf & "                    To" & vbCrLf & "                      "))
@@ -476,7 +476,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & " </table>" & vbCrLf & "     </div>" & vbCrLf & "    " & vbCrLf & "   " & vbCrLf & "   " & vbCrLf & "     <div id=""divBorder"" class=""LGBorder"" style="" width: 100%; color: Black;box-sizing: border-box;padding: 4px;margin-top:2px; "">" & vbCrLf & "     "))
             patientRepeater = BuildRptpat()
             parser.AddParsedSubObject(patientRepeater)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13416, 435, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2036, 24, True))
         End Sub
 
         <DebuggerNonUserCode()>
@@ -514,7 +514,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "   " & vbCrLf & "     "))
             manager = BuildScriptManager1()
             parser.AddParsedSubObject(manager)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13851, 418, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2060, 40, True))
             panel = BuildUpdatePanel1()
             parser.AddParsedSubObject(panel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    <div class=""Spacerdiv""></div>" & vbCrLf & "                " & vbCrLf & "                              " & vbCrLf & "    "))

@@ -1,0 +1,70 @@
+#!/usr/bin/env bash
+# ./site.sh start   builds the site and starts it on 127.0.0.1: fastcgi-mono-server4, nginx
+# ./site.sh stop    stops each process that start started, by its process id
+# ./site.sh test    starts the site, runs the tests against it, and stops it
+set -euo pipefail
+cd "$(dirname "$0")"
+. ./site.settings
+ROOT=$PWD
+RUN=$ROOT/run
+PAGE_URL=http://127.0.0.1:$WEB_PORT/IP/DischargedPatientSearch.aspx
+
+start() {
+    dotnet build src/App.vbproj
+    mkdir -p "$RUN"
+    fastcgi-mono-server4 /applications=/:"$ROOT/site/" /socket=tcp:127.0.0.1:"$FASTCGI_PORT" > "$RUN/fastcgi.log" 2>&1 &
+    echo $! > "$RUN/fastcgi.pid"
+    cat > "$RUN/nginx.conf" <<CONF
+daemon off;
+pid $RUN/nginx.pid;
+error_log $RUN/nginx.log;
+events {}
+http {
+    include /etc/nginx/mime.types;
+    access_log off;
+    client_body_temp_path $RUN/nginx-body;
+    fastcgi_temp_path $RUN/nginx-fastcgi;
+    server {
+        listen 127.0.0.1:$WEB_PORT;
+        root $ROOT/site;
+        location ~ \.(aspx|axd)\$ {
+            include /etc/nginx/fastcgi_params;
+            fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
+            fastcgi_param PATH_INFO "";
+            fastcgi_pass 127.0.0.1:$FASTCGI_PORT;
+        }
+    }
+}
+CONF
+    nginx -c "$RUN/nginx.conf" >> "$RUN/nginx.log" 2>&1 &
+    echo $! > "$RUN/nginx.pid"
+    for i in $(seq 60); do
+        if curl -sf -o /dev/null "$PAGE_URL"; then
+            echo "$PAGE_URL"
+            return
+        fi
+        sleep 1
+    done
+    echo "the site did not start: see $RUN/*.log" >&2
+    return 1
+}
+
+stop() {
+    for pidfile in "$RUN"/*.pid; do
+        [ -e "$pidfile" ] && kill "$(cat "$pidfile")" 2>/dev/null || true
+        rm -f "$pidfile"
+    done
+}
+
+run_tests() {
+    trap stop EXIT
+    start
+    SITE_URL=$PAGE_URL dotnet test tests/Tests.vbproj
+}
+
+case "${1:-}" in
+    start) start ;;
+    stop) stop ;;
+    test) run_tests ;;
+    *) echo "usage: $0 start|stop|test" >&2; exit 2 ;;
+esac
