@@ -10,6 +10,7 @@ RUN=$ROOT/run
 PAGE_URL=http://127.0.0.1:$WEB_PORT/IP/DischargedPatientSearch.aspx
 
 start() {
+    npm ci --no-audit --no-fund
     dotnet build src/App.vbproj
     mkdir -p "$RUN"
     fastcgi-mono-server4 /applications=/:"$ROOT/site/" /socket=tcp:127.0.0.1:"$FASTCGI_PORT" > "$RUN/fastcgi.log" 2>&1 &
@@ -33,6 +34,17 @@ http {
             fastcgi_param PATH_INFO "";
             fastcgi_pass 127.0.0.1:$FASTCGI_PORT;
         }
+        # The npm packages, at the paths that the page names
+        location = /jqueryui/js/jquery-1.9.0.min.js { alias $ROOT/node_modules/jquery/jquery.min.js; }
+        location = /jquery/jquery.dataTables.min.js { alias $ROOT/node_modules/datatables/media/js/jquery.dataTables.min.js; }
+        location = /jqueryui/js/jquery-ui-1.10.0.min.js {
+            alias $ROOT/node_modules/jquery-ui/jquery-ui.js;
+            # The package's file opens with a CommonJS require of jquery; in the page, jQuery is already global.
+            sub_filter "var jQuery = require('jquery');" "";
+            sub_filter_types application/javascript;
+        }
+        location = /jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css { alias $ROOT/node_modules/jquery-ui/themes/cupertino/jquery-ui.css; }
+        location /jqueryui/css/cupertino/images/ { alias $ROOT/node_modules/jquery-ui/themes/cupertino/images/; }
     }
 }
 CONF

@@ -16,4 +16,18 @@ Public Class PageTests
         Assert.Matches("<input type=""submit"" name=""btnClear"" value=""Clear \[Alt\+C\]""", Html)
     End Sub
 
+    <Fact>
+    Public Sub EveryStylesheetScriptAndThePlaceholderImageIsServed()
+        Dim Html As String = Client.GetStringAsync(PageUrl).Result
+        Dim Urls As New List(Of String) From {"../Img/nophoto.png"}
+        For Each Found As Match In Regex.Matches(Html, "<(?:link href|script src)=""(\.\./[^""]+)""")
+            Urls.Add(Found.Groups(1).Value)
+        Next
+        Assert.Equal(10, Urls.Count)
+        For Each Url As String In Urls
+            Dim Response As HttpResponseMessage = Client.GetAsync(New Uri(New Uri(PageUrl), Url)).Result
+            Assert.True(Response.IsSuccessStatusCode, Url & " answered " & CInt(Response.StatusCode))
+        Next
+    End Sub
+
 End Class
