@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# ./site.sh start   builds the site and starts it on 127.0.0.1: fastcgi-mono-server4, nginx
+# ./site.sh start   builds the site and starts it on 127.0.0.1: the SQL Server stand-in, fastcgi-mono-server4, nginx
 # ./site.sh stop    stops each process that start started, by its process id
 # ./site.sh test    starts the site, runs the tests against it, and stops it
 set -euo pipefail
@@ -12,7 +12,10 @@ PAGE_URL=http://127.0.0.1:$WEB_PORT/IP/DischargedPatientSearch.aspx
 start() {
     npm ci --no-audit --no-fund
     dotnet build src/App.vbproj
-    mkdir -p "$RUN"
+    dotnet build stubs/SqlServer/SqlServer.vbproj
+    mkdir -p "$RUN" "$(dirname "$DATABASE")"
+    dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll "$SQL_PORT" "$DATABASE" src/Schema.sql > "$RUN/sqlserver.log" 2>&1 &
+    echo $! > "$RUN/sqlserver.pid"
     fastcgi-mono-server4 /applications=/:"$ROOT/site/" /socket=tcp:127.0.0.1:"$FASTCGI_PORT" > "$RUN/fastcgi.log" 2>&1 &
     echo $! > "$RUN/fastcgi.pid"
     cat > "$RUN/nginx.conf" <<CONF
@@ -51,7 +54,7 @@ CONF
     nginx -c "$RUN/nginx.conf" >> "$RUN/nginx.log" 2>&1 &
     echo $! > "$RUN/nginx.pid"
     for i in $(seq 60); do
-        if curl -sf -o /dev/null "$PAGE_URL"; then
+        if curl -sf -o /dev/null "$PAGE_URL" && (exec 3<>"/dev/tcp/127.0.0.1/$SQL_PORT") 2>/dev/null; then
             echo "$PAGE_URL"
             return
         fi
