@@ -74,7 +74,7 @@ stop() {
 run_tests() {
     trap stop EXIT
     start
-    SITE_URL=$PAGE_URL dotnet test tests/Tests.vbproj
+    SITE_URL=$PAGE_URL DATABASE=$ROOT/$DATABASE dotnet test tests/Tests.vbproj
 }
 
 case "${1:-}" in

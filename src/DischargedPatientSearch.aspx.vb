@@ -33,4 +33,34 @@ Partial Public Class IP_DischargedPatientSearch
     Protected WithEvents UpdatePanel1 As Global.System.Web.UI.UpdatePanel
     Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
+    ''' <summary>
+    ''' From and To as the page writes them: TodayDate()'s text, or the date picker's (dd/MM/yy in jQuery UI).
+    ''' </summary>
+    Private Shared ReadOnly DateFormats As String() = {"dd/MM/yyyy", "dd/MMMM/yyyy"}
+
+    Protected Sub butsearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butsearch.Click
+        Dim FromDate, ToDate As Date
+        If Date.TryParseExact(txtfrom.Text, DateFormats, CultureInfo.InvariantCulture, DateTimeStyles.None, FromDate) AndAlso
+           Date.TryParseExact(txtto.Text, DateFormats, CultureInfo.InvariantCulture, DateTimeStyles.None, ToDate) Then
+            Using Con As New SqlConnection(ConfigurationManager.ConnectionStrings("ConnectionString").ConnectionString)
+                Dim Cmd As New SqlCommand("SELECT I.IP_NO, I.PT_NO, I.IPD_DATE, I.IPD_DISC, P.PtPhoto, P.Photo, I.DO_CODE, P.SAC_ALIAS, P.PTC_PTNAME, D.doc_name, I.BDC_NO, B.NSC_ALIAS, B.RMC_OCCUPBY" &
+                    " FROM InPatient I JOIN Patient P ON P.PT_NO = I.PT_NO LEFT JOIN Doctor D ON D.DO_CODE = I.DO_CODE LEFT JOIN Bed B ON B.BDC_NO = I.BDC_NO" &
+                    " WHERE I.IPD_DISC >= @FromDate AND I.IPD_DISC < @ToDate ORDER BY I.IPD_DISC", Con)
+                Cmd.Parameters.Add("@FromDate", SqlDbType.DateTime).Value = FromDate
+                Cmd.Parameters.Add("@ToDate", SqlDbType.DateTime).Value = ToDate.AddDays(1)
+                Dim Da As New SqlDataAdapter(Cmd)
+                Da.Fill(ResultTable)
+            End Using
+        End If
+        rptpat.DataSource = ResultTable
+        rptpat.DataBind()
+    End Sub
+
+    Protected Sub btnClear_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClear.Click
+        txtfrom.Text = ""
+        txtto.Text = ""
+        rptpat.DataSource = ResultTable
+        rptpat.DataBind()
+    End Sub
+
 End Class
