@@ -229,11 +229,11 @@ Namespace ASP
             literal.SetStaticString(0, vbCrLf & "    <tr  class=""Selectedrow"" > " & vbCrLf & "    <td>")
             literal.SetStaticString(1, "</td>" & vbCrLf & "     <td >        " & vbCrLf & "       " & vbCrLf & "    " & vbCrLf & vbCrLf & "           ")
             literal.SetStaticString(2, " " & vbCrLf & vbCrLf & vbCrLf & "         ")
-            AddHandler literal.DataBinding, AddressOf __DataBind__control13
+            AddHandler literal.DataBinding, AddressOf AdmitDateLiteral_DataBinding
             Return literal
         End Function
 
-        Public Sub __DataBind__control13(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub AdmitDateLiteral_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, Convert.ToString(container.ItemIndex + 1, CultureInfo.CurrentCulture))
@@ -246,11 +246,11 @@ Namespace ASP
             ipHidden.TemplateControl = Me
             ipHidden.ID = "hdnipnum"
             CType(ipHidden, IAttributeAccessor).SetAttribute("type", "hidden")
-            AddHandler ipHidden.DataBinding, AddressOf __DataBinding__control14
+            AddHandler ipHidden.DataBinding, AddressOf IpNumberHidden_DataBinding
             Return ipHidden
         End Function
 
-        Public Sub __DataBinding__control14(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub IpNumberHidden_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim ipHidden As HtmlInputHidden = CType(sender, HtmlInputHidden)
             Dim container As RepeaterItem = CType(ipHidden.BindingContainer, RepeaterItem)
             ipHidden.Value = Convert.ToString(container.DataItem("IP_NO"), CultureInfo.CurrentCulture)
@@ -262,11 +262,11 @@ Namespace ASP
             literal.TemplateControl = Me
             literal.SetStaticString(0, vbCrLf & "     </td>" & vbCrLf & "      <td >" & vbCrLf & "        " & vbCrLf & "           ")
             literal.SetStaticString(1, " " & vbCrLf & "     </td>" & vbCrLf & "     <td>" & vbCrLf & "         ")
-            AddHandler literal.DataBinding, AddressOf __DataBind__control15
+            AddHandler literal.DataBinding, AddressOf DischargeDateLiteral_DataBinding
             Return literal
         End Function
 
-        Public Sub __DataBind__control15(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub DischargeDateLiteral_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, Convert.ToString(If(Not IsDBNull(container.DataItem("IPD_DISC")), New GenFunction().GetDateString(container.DataItem("IPD_DISC"), "dd/MM/yyyy hh:mm tt"), ""), CultureInfo.CurrentCulture))
@@ -278,11 +278,11 @@ Namespace ASP
             numberLabel.TemplateControl = Me
             numberLabel.ApplyStyleSheetSkin(Me)
             numberLabel.ID = "lblpatno"
-            AddHandler numberLabel.DataBinding, AddressOf __DataBinding__control16
+            AddHandler numberLabel.DataBinding, AddressOf PatientNumberLabel_DataBinding
             Return numberLabel
         End Function
 
-        Public Sub __DataBinding__control16(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub PatientNumberLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim numberLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(numberLabel.BindingContainer, RepeaterItem)
             numberLabel.Text = Convert.ToString(container.DataItem("PT_NO"), CultureInfo.CurrentCulture)
@@ -296,11 +296,11 @@ Namespace ASP
             literal.SetStaticString(1, "'" & vbCrLf & "                                            data-ptno='")
             literal.SetStaticString(2, "' data-docode='")
             literal.SetStaticString(3, "' alt="""" />" & vbCrLf & "         ")
-            AddHandler literal.DataBinding, AddressOf __DataBind__control17
+            AddHandler literal.DataBinding, AddressOf PatientPhotoLiteral_DataBinding
             Return literal
         End Function
 
-        Public Sub __DataBind__control17(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub PatientPhotoLiteral_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, Convert.ToString(IIf(Me.Eval("PtPhoto").ToString() = "", "../Img/nophoto.png", Me.Eval("Photo") & "/" & Me.Eval("PtPhoto")), CultureInfo.CurrentCulture))
@@ -314,11 +314,11 @@ Namespace ASP
             nameLabel.TemplateControl = Me
             nameLabel.ApplyStyleSheetSkin(Me)
             nameLabel.ID = "lblpatname"
-            AddHandler nameLabel.DataBinding, AddressOf __DataBinding__control18
+            AddHandler nameLabel.DataBinding, AddressOf PatientNameLabel_DataBinding
             Return nameLabel
         End Function
 
-        Public Sub __DataBinding__control18(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub PatientNameLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim nameLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(nameLabel.BindingContainer, RepeaterItem)
             nameLabel.ToolTip = Convert.ToString(container.DataItem("SAC_ALIAS").ToString().Replace(".", "") & ". " & container.DataItem("PTC_PTNAME"), CultureInfo.CurrentCulture)
@@ -331,11 +331,11 @@ Namespace ASP
             doctorLabel.TemplateControl = Me
             doctorLabel.ApplyStyleSheetSkin(Me)
             doctorLabel.ID = "lbldocname"
-            AddHandler doctorLabel.DataBinding, AddressOf __DataBinding__control19
+            AddHandler doctorLabel.DataBinding, AddressOf DoctorNameLabel_DataBinding
             Return doctorLabel
         End Function
 
-        Public Sub __DataBinding__control19(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub DoctorNameLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim doctorLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(doctorLabel.BindingContainer, RepeaterItem)
             doctorLabel.ToolTip = Convert.ToString(container.DataItem("doc_name").ToString().Replace("..", "."), CultureInfo.CurrentCulture)
@@ -348,11 +348,11 @@ Namespace ASP
             bedLabel.TemplateControl = Me
             bedLabel.ApplyStyleSheetSkin(Me)
             bedLabel.ID = "lblbed"
-            AddHandler bedLabel.DataBinding, AddressOf __DataBinding__control20
+            AddHandler bedLabel.DataBinding, AddressOf BedLabel_DataBinding
             Return bedLabel
         End Function
 
-        Public Sub __DataBinding__control20(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub BedLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim bedLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(bedLabel.BindingContainer, RepeaterItem)
             bedLabel.Text = Convert.ToString(container.DataItem("BDC_NO"), CultureInfo.CurrentCulture)
@@ -364,11 +364,11 @@ Namespace ASP
             wardLabel.TemplateControl = Me
             wardLabel.ApplyStyleSheetSkin(Me)
             wardLabel.ID = "lblward"
-            AddHandler wardLabel.DataBinding, AddressOf __DataBinding__control21
+            AddHandler wardLabel.DataBinding, AddressOf WardLabel_DataBinding
             Return wardLabel
         End Function
 
-        Public Sub __DataBinding__control21(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub WardLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim wardLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(wardLabel.BindingContainer, RepeaterItem)
             wardLabel.Text = Convert.ToString(container.DataItem("NSC_ALIAS"), CultureInfo.CurrentCulture)
@@ -380,11 +380,11 @@ Namespace ASP
             occupiedLabel.TemplateControl = Me
             occupiedLabel.ApplyStyleSheetSkin(Me)
             occupiedLabel.ID = "lbloccupied"
-            AddHandler occupiedLabel.DataBinding, AddressOf __DataBinding__control22
+            AddHandler occupiedLabel.DataBinding, AddressOf OccupiedByLabel_DataBinding
             Return occupiedLabel
         End Function
 
-        Public Sub __DataBinding__control22(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub OccupiedByLabel_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim occupiedLabel As Label = CType(sender, Label)
             Dim container As RepeaterItem = CType(occupiedLabel.BindingContainer, RepeaterItem)
             occupiedLabel.Text = Convert.ToString(container.DataItem("RMC_OCCUPBY"), CultureInfo.CurrentCulture)
