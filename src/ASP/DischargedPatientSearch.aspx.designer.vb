@@ -88,21 +88,13 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Function BuildPageHead() As HtmlHead
             Dim head As New HtmlHead("head")
-            Dim meta As HtmlMeta = BuildViewportMeta()
-            Dim title As HtmlTitle
-            Dim link1, link2, link3, link4 As HtmlLink
             Dim parser As IParserAccessor = head
-            parser.AddParsedSubObject(meta)
-            title = BuildPageTitle()
-            parser.AddParsedSubObject(title)
-            link1 = BuildEmrStyleLink()
-            parser.AddParsedSubObject(link1)
-            link2 = BuildPatientRecordStyleLink()
-            parser.AddParsedSubObject(link2)
-            link3 = BuildJQueryUIStyleLink()
-            parser.AddParsedSubObject(link3)
-            link4 = BuildPaginationStyleLink()
-            parser.AddParsedSubObject(link4)
+            parser.AddParsedSubObject(BuildViewportMeta())
+            parser.AddParsedSubObject(BuildPageTitle())
+            parser.AddParsedSubObject(BuildEmrStyleLink())
+            parser.AddParsedSubObject(BuildPatientRecordStyleLink())
+            parser.AddParsedSubObject(BuildJQueryUIStyleLink())
+            parser.AddParsedSubObject(BuildPaginationStyleLink())
             head.SetRenderMethodDelegate(New RenderMethod(AddressOf RenderPageHead))
             Return head
         End Function
@@ -302,7 +294,6 @@ Namespace ASP
 
         Public Sub PatientPhotoLiteral_DataBinding(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, Convert.ToString(IIf(Me.Eval("PtPhoto").ToString() = "", "../Img/nophoto.png", Me.Eval("Photo") & "/" & Me.Eval("PtPhoto")), CultureInfo.CurrentCulture))
             literal.SetDataBoundString(1, Convert.ToString(Me.Eval("PT_NO"), CultureInfo.CurrentCulture))
             literal.SetDataBoundString(2, Convert.ToString(Me.Eval("DO_CODE"), CultureInfo.CurrentCulture))
@@ -489,8 +480,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Sub BuildUpdatePanelTriggers(ByVal triggers As UpdatePanelTriggerCollection)
-            Dim trigger As AsyncPostBackTrigger = BuildLoadTrigger()
-            triggers.Add(trigger)
+            triggers.Add(BuildLoadTrigger())
         End Sub
 
         <DebuggerNonUserCode()>
@@ -508,15 +498,11 @@ Namespace ASP
             Dim pageForm As New HtmlForm()
             form1 = pageForm
             pageForm.ID = "form1"
-            Dim manager As ScriptManager
-            Dim panel As UpdatePanel
             Dim parser As IParserAccessor = pageForm
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "   " & vbCrLf & "     "))
-            manager = BuildScriptManager1()
-            parser.AddParsedSubObject(manager)
+            parser.AddParsedSubObject(BuildScriptManager1())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2060, 40, True))
-            panel = BuildUpdatePanel1()
-            parser.AddParsedSubObject(panel)
+            parser.AddParsedSubObject(BuildUpdatePanel1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    <div class=""Spacerdiv""></div>" & vbCrLf & "                " & vbCrLf & "                              " & vbCrLf & "    "))
             Return pageForm
         End Function
@@ -524,15 +510,11 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Sub BuildControlTree(ByVal target As ip_dischargedpatientsearch_aspx)
             InitializeCulture()
-            Dim head As HtmlHead
-            Dim pageForm As HtmlForm
             Dim parser As IParserAccessor = target
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            head = BuildPageHead()
-            parser.AddParsedSubObject(head)
+            parser.AddParsedSubObject(BuildPageHead())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    "))
-            pageForm = BuildForm1()
-            parser.AddParsedSubObject(pageForm)
+            parser.AddParsedSubObject(BuildForm1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>"))
         End Sub
 
