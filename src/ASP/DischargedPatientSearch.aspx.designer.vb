@@ -11,7 +11,7 @@ Namespace ASP
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared wrappedFileDependencies As Object
 
         <DebuggerNonUserCode()>
         Public Sub New()
@@ -21,7 +21,7 @@ Namespace ASP
                 Dim dependencies(1) As String
                 dependencies(0) = "~/IP/DischargedPatientSearch.aspx"
                 dependencies(1) = "~/IP/DischargedPatientSearch.aspx.vb"
-                fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                wrappedFileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 initialized = True
             End If
             Me.Server.ScriptTimeout = 30000000
@@ -523,7 +523,7 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             Me.SetStringResourcePointer(stringResource, 0)
             BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(fileDependencies)
+            Me.AddWrappedFileDependencies(wrappedFileDependencies)
             Me.Request.ValidateInput()
         End Sub
 
